@@ -167,10 +167,10 @@ Public Class frmCalc
         'Calculate MapPoint window size
         Me.Left = MapApp.Left + CalcSettings.Instance.Left
         Me.Top = MapApp.Top + CalcSettings.Instance.Top
-        ' Only the two heights 154 and 475 are restored; any other stored value is reset to 154
-        ' and the form keeps its designer height.
+        ' Only the two heights that the status bar arrow sets, the minimum and the maximum, are
+        ' restored; any other stored value is reset to 154 and the form keeps its designer height.
         Select Case CalcSettings.Instance.Height
-            Case 154, 475
+            Case Me.MinimumSize.Height, Me.MaximumSize.Height
                 Me.Height = CalcSettings.Instance.Height
             Case Else
                 CalcSettings.Instance.Height = 154
@@ -221,6 +221,13 @@ Public Class frmCalc
         LastFileSaved = String.Empty
         OpenDataFile = False
         Dim boolResults As Boolean = False
+        tNameOrigin = cboOrigin.Text
+        tNameDestination = cboDestination.Text
+        Pushpins_Origin = objDataSets(tNameOrigin)
+        Pushpins_Destination = objDataSets(tNameDestination)
+        If chbHideMP.Checked Then
+            MapApp.Visible = False
+        End If
 
         'if rbHour unit is selected
         Dim TimeDiv As Double = 24
@@ -353,6 +360,8 @@ Public Class frmCalc
                 ' Calculate all sets
                 iCount = pTotalOrigins * pTotalDestinations
             End If
+            iTime = Date.Now
+            bgwCalculate.RunWorkerAsync()
 
             rsOrigin.MoveFirst()
             While Not rsOrigin.EOF
@@ -374,6 +383,7 @@ Public Class frmCalc
                     End If
 
                     Dim iSkip As Integer = 0
+                    Dim iDest As Integer = 1
                     rsDestination.MoveFirst()
 
                     While Not rsDestination.EOF
@@ -394,8 +404,11 @@ Public Class frmCalc
                                     drCost(rsDestination.Pushpin.Name) = DBNull.Value
                                     iSkip = 1
                                     rsDestination.MoveNext()
+                                    iDest += 1
                                 Next
                             End If
+                            ' Each destination fills its own column, named as the header loop named it.
+                            tDestName = drCost.Table.Columns(iDest).ColumnName
                             If Not StopCalc Then
                                 ToolStripStatusLabel1.Text = "Number of calculations complete: " _
                                     + iCurrent.ToString + " out of " + iCount.ToString()
@@ -413,31 +426,32 @@ Public Class frmCalc
                                 objRoute.Waypoints.Add(rsDestination.Pushpin.Location, String.Empty)
                                 Try
                                     objRoute.Calculate()
-                                    drDist(rsDestination.Pushpin.Name) = objRoute.Distance
+                                    drDist(tDestName) = objRoute.Distance
                                     ' Route times are scaled by TimeMult * TimeDiv: 1 for days, 24
                                     ' for hours, 1440 for minutes, so 0.5 becomes 0.5, 12 or 720.
-                                    drTime(rsDestination.Pushpin.Name) = objRoute.DrivingTime * TimeMult * TimeDiv
-                                    drTrip(rsDestination.Pushpin.Name) = objRoute.TripTime * TimeMult * TimeDiv
-                                    drCost(rsDestination.Pushpin.Name) = objRoute.Cost
+                                    drTime(tDestName) = objRoute.DrivingTime * TimeMult * TimeDiv
+                                    drTrip(tDestName) = objRoute.TripTime * TimeMult * TimeDiv
+                                    drCost(tDestName) = objRoute.Cost
 
                                 Catch ex As Exception
-                                    drDist(rsDestination.Pushpin.Name) = DBNull.Value
-                                    drTime(rsDestination.Pushpin.Name) = DBNull.Value
-                                    drTrip(rsDestination.Pushpin.Name) = DBNull.Value
-                                    drCost(rsDestination.Pushpin.Name) = DBNull.Value
+                                    drDist(tDestName) = DBNull.Value
+                                    drTime(tDestName) = DBNull.Value
+                                    drTrip(tDestName) = DBNull.Value
+                                    drCost(tDestName) = DBNull.Value
                                     DTCErrorLog.WriteToErrorLog(ex.Source, ex.Message, ex.StackTrace, _
                                     "DistTimeCalc.frmCalc.btnCreateList_Click error: " & tName & sLocation)
                                 End Try
                                 objRoute.Clear()
                             Else
-                                drDist(rsDestination.Pushpin.Name) = 0
-                                drTime(rsDestination.Pushpin.Name) = 0
-                                drTrip(rsDestination.Pushpin.Name) = 0
-                                drCost(rsDestination.Pushpin.Name) = 0
+                                drDist(tDestName) = 0
+                                drTime(tDestName) = 0
+                                drTrip(tDestName) = 0
+                                drCost(tDestName) = 0
 
                             End If ' end coordinates test
                         End If
                         rsDestination.MoveNext()
+                        iDest += 1
                         iCurrent += 1
                         iCalc = iCurrent
                     End While
@@ -465,6 +479,8 @@ Public Class frmCalc
                                  & "please contact the developer. " & vbNewLine & vbNewLine)
         End Try
 
+        ' The run is over even where unmatched origins left the count short, so frmProgress closes.
+        iCalc = iCount
         ' SaveData runs even after an error in the loop, so whatever rows were built are offered
         ' for saving.
         boolResults = SaveData()
