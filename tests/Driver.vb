@@ -82,6 +82,7 @@ Friend Class Driver
         t.SetApartmentState(ApartmentState.STA)
         t.Start()
         ready.WaitOne()
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() ui.Invoke(New MethodInvoker(AddressOf Application.ExitThread))
         Return ui
     End Function
 
@@ -96,7 +97,12 @@ Friend Class Driver
                            Catch ex As Exception
                                failure = ex
                            End Try
-                           If Form IsNot Nothing Then Form.Close()
+                           If Form IsNot Nothing Then
+                               While Form.bgwCalculate.IsBusy
+                                   Application.DoEvents()
+                               End While
+                               Form.Close()
+                           End If
                            done.Set()
                        End Sub)
         Assert.True(done.WaitOne(60000), "the test's body did not end")

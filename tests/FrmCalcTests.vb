@@ -273,7 +273,7 @@ Public Class FrmCalcTests
         Dim viewer As String = Path.Combine(Driver.Home, "viewer.sh")
         Dim opened As String = Path.Combine(Driver.Home, "opened.txt")
         File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "echo ""$1"" > '" & opened & "'" & vbLf)
-        Process.Start("chmod", "+x " & viewer).WaitForExit()
+        Diagnostics.Process.Start("chmod", "+x " & viewer).WaitForExit()
         Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
         Dim chm As String = Path.Combine(Path.GetDirectoryName(GetType(frmCalc).Assembly.Location), "ADTC CHM Help.chm")
         Dim d As New Driver
