@@ -113,10 +113,16 @@ Friend Class Driver
 
     ''' <summary>
     ''' Answers each modal window once it shows, through BeginInvoke so that a window it opens in
-    ''' turn is answered too.
+    ''' turn is answered too; the progress window's thread may change the list of forms meanwhile.
     ''' </summary>
     Private Sub Answer()
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+        Dim forms As List(Of Form)
+        Try
+            forms = Application.OpenForms.Cast(Of Form)().ToList()
+        Catch ex As InvalidOperationException
+            Return
+        End Try
+        For Each f As Form In forms
             If Not f.Modal OrElse Not f.Visible OrElse TypeOf f Is frmProgress OrElse Not Answered.Add(f) Then Continue For
             AddHandler f.VisibleChanged, Sub() Answered.Remove(f)
             Captions.Add(f.Text)
