@@ -419,7 +419,9 @@ Public Class frmCalc
                             Me.Refresh()
                             'checks to see if the origin and destination
                             'are the same, if not it will add the locations to the route
-                            If rsOrigin.Pushpin.Name <> rsDestination.Pushpin.Name Then
+                            '(in one list, a repeated name at another position is another pushpin)
+                            If rsOrigin.Pushpin.Name <> rsDestination.Pushpin.Name _
+                                Or (tNameOrigin = tNameDestination And iOrigin <> iDest) Then
                                 ' Each pair is routed on its own with two waypoints, and the route
                                 ' is cleared after every pair so waypoints never build up.
                                 objRoute.Waypoints.Add(rsOrigin.Pushpin.Location, String.Empty)

@@ -102,6 +102,16 @@ Public Class FrmCalcTests
         Assert.Equal({"Origin(Miles)", "Depot", "Spokane", "Depot - 3"}, distance(0))
         Assert.InRange(Value(distance(1), 1), 140, 150)
         Assert.Equal(distance(1)(2), distance(1)(3))
+        Driver.Map("B,Depot,45.5152,-122.6784,", "B,Spokane,47.6588,-117.4260,", "B,Depot,44.9429,-123.0351,")
+        d.Run(Sub()
+                  Dim f As frmCalc = d.Start()
+                  f.cboPrefOutput.SelectedIndex = 3
+                  f.ButtonCreateList.PerformClick()
+              End Sub)
+        distance = Driver.ReadCsv(Path.Combine(Driver.Home, "B-B.csv"))("Distance")
+        Assert.Equal("0", distance(1)(1))
+        Assert.InRange(Value(distance(1), 3), 40, 50)
+        Assert.Equal(distance(1)(3), distance(3)(1))
     End Sub
 
     <Fact>
