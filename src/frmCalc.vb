@@ -674,8 +674,8 @@ Public Class frmCalc
 
             Dim xmldocument As New XmlDocument
             Dim settings As New XmlReaderSettings
-            ' A DOCTYPE in the downloaded file makes the load throw, and the empty catch below
-            ' swallows it.
+            ' A DOCTYPE in the downloaded file makes the load throw, and the catch below reports
+            ' the failed check.
             settings.DtdProcessing = DtdProcessing.Prohibit
             Using reader As XmlReader = XmlReader.Create("http://www.sample-software.example/latestVersionAvailable.xml", settings)
                 xmldocument.Load(reader)
@@ -700,12 +700,18 @@ Public Class frmCalc
                  & vbNewLine & vbNewLine & "for the latest update or click [No] to continue with the current " _
                   & "use of this program."
         Catch ex As Exception
-
+            MsgBox("The latest version could not be checked at this time." & vbNewLine & vbNewLine _
+                & Err.Description, MsgBoxStyle.Exclamation, "Check for Update")
+            Return False
         End Try
 
-        ' Versions compare as text; an empty value from a failed download never exceeds the stored
-        ' version, so the "latest version" message is shown.
-        If latestProductVersion > pProductVersion Then
+        ' Versions compare part by part as numbers, so 4.10 is newer than 4.9; a version that
+        ' can't be read counts as 0.0.
+        Dim latestVersion As Version = Nothing
+        Dim installedVersion As Version = Nothing
+        Version.TryParse(latestProductVersion, latestVersion)
+        Version.TryParse(pProductVersion, installedVersion)
+        If If(latestVersion, New Version) > If(installedVersion, New Version) Then
             CheckForUpdate = True
             If MsgBox(latestVersionAvailable, MsgBoxStyle.YesNo, "Check for Update") = MsgBoxResult.Yes Then
                 Try
