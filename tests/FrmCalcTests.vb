@@ -93,21 +93,18 @@ Public Class FrmCalcTests
     Public Sub RepeatedDestinationNamesKeepTheirOwnColumns()
         Driver.Map("A,Seattle,47.6062,-122.3321,", "B,Depot,45.5152,-122.6784,", "B,Spokane,47.6588,-117.4260,", "B,Depot,47.6588,-117.4260,")
         Dim d As New Driver
-        d.Run(Sub()
-                  Dim f As frmCalc = d.Start()
-                  f.cboPrefOutput.SelectedIndex = 3
-                  f.ButtonCreateList.PerformClick()
-              End Sub)
+        Dim calculateAsCsv As Action = Sub()
+                                           Dim f As frmCalc = d.Start()
+                                           f.cboPrefOutput.SelectedIndex = 3
+                                           f.ButtonCreateList.PerformClick()
+                                       End Sub
+        d.Run(calculateAsCsv)
         Dim distance = Driver.ReadCsv(Path.Combine(Driver.Home, "A-B.csv"))("Distance")
         Assert.Equal({"Origin(Miles)", "Depot", "Spokane", "Depot - 3"}, distance(0))
         Assert.InRange(Value(distance(1), 1), 140, 150)
         Assert.Equal(distance(1)(2), distance(1)(3))
         Driver.Map("B,Depot,45.5152,-122.6784,", "B,Spokane,47.6588,-117.4260,", "B,Depot,44.9429,-123.0351,")
-        d.Run(Sub()
-                  Dim f As frmCalc = d.Start()
-                  f.cboPrefOutput.SelectedIndex = 3
-                  f.ButtonCreateList.PerformClick()
-              End Sub)
+        d.Run(calculateAsCsv)
         distance = Driver.ReadCsv(Path.Combine(Driver.Home, "B-B.csv"))("Distance")
         Assert.Equal("0", distance(1)(1))
         Assert.InRange(Value(distance(1), 3), 40, 50)
