@@ -561,8 +561,7 @@ Public Class frmCalc
     ''' Toggles the form between its minimum and maximum height.
     ''' </summary>
     Private Sub ToolStripStatusLabel2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripStatusLabel2.Click
-        Dim ii As Drawing.Size = Me.Size
-        If ii.Height = Me.MaximumSize.Height Then
+        If Me.Height = Me.MaximumSize.Height Then
             Me.Height = Me.MinimumSize.Height
         Else
             Me.Height = Me.MaximumSize.Height
