@@ -631,7 +631,6 @@ Public Class frmCalc
                 ' The index order is Distance, Time, Trip, Cost, the same order the tables were
                 ' merged into rst.
                 Dim OtherTables(3) As Boolean
-                OtherTables = {False, False, False, False}
                 If chbExportDist.Checked = True Then
                     OtherTables(0) = True
                 End If
