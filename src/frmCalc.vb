@@ -630,20 +630,20 @@ Public Class frmCalc
                 End If
                 ' The index order is Distance, Time, Trip, Cost, the same order the tables were
                 ' merged into rst.
-                Dim OtherTables(3) As Boolean
+                Dim ExportTables(3) As Boolean
                 If chbExportDist.Checked = True Then
-                    OtherTables(0) = True
+                    ExportTables(0) = True
                 End If
                 If chbExportTime.Checked = True Then
-                    OtherTables(1) = True
+                    ExportTables(1) = True
                 End If
                 If chbExportTrip.Checked = True Then
-                    OtherTables(2) = True
+                    ExportTables(2) = True
                 End If
                 If chbExportCost.Checked = True Then
-                    OtherTables(3) = True
+                    ExportTables(3) = True
                 End If
-                OpenDataFile = CreateFile(LastFileSaved, rst, OtherTables)
+                OpenDataFile = CreateFile(LastFileSaved, rst, ExportTables)
                 SaveData = True
             End If
         Catch ex As Exception
