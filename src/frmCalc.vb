@@ -397,7 +397,7 @@ Public Class frmCalc
                             ' diagonal are routed; iSkip keeps this to once per origin row.
                             If chbSym.Checked And iSkip = 0 And tNameDestination = tNameOrigin Then
                                 ' Only have loops for half of the calculations
-                                For iCount1 As Integer = 1 To iOrigin - 1
+                                For iSkipped As Integer = 1 To iOrigin - 1
                                     drDist(rsDestination.Pushpin.Name) = DBNull.Value
                                     drTime(rsDestination.Pushpin.Name) = DBNull.Value
                                     drTrip(rsDestination.Pushpin.Name) = DBNull.Value
